@@ -112,6 +112,8 @@ Public Class BindingBest
         col = New DataColumn("Progress", GetType(System.Int32))
         dt.Columns.Add(col)
 
+        ' The key lets DataSource merge a reload into the rows already loaded.
+        dt.PrimaryKey = New DataColumn() {dt.Columns("ProjID")}
 
         Return dt
     End Function

@@ -414,6 +414,11 @@ Public Class frmBaseBindable
     End Sub
 
     Private Sub Default_Parse_Text(ByVal sender As Object, ByVal e As ConvertEventArgs)
+        ' Mono's binding writes into the row without the BeginEdit that .NET's makes first: an
+        ' editable row is put in edit here, so the typed value stays proposed until Accept or Discard.
+        With CType(CType(sender, Binding).BindingManagerBase.Current, DataRowView)
+            If .DataView.AllowEdit Then .BeginEdit()
+        End With
         ' Only a string going to a string target is mapped. An empty box or "(vuoto)" becomes
         ' DBNull, so an empty filter cell adds no condition.
         If e.Value.GetType Is e.DesiredType Then
@@ -681,11 +686,13 @@ Public Class frmBaseBindable
                         Exit Sub
                     End Try
                 End If
-                Me.SetReadonly(True)
-
                 Me.DataSourceView.AllowDelete = False
                 Me.DataSourceView.AllowEdit = False
                 Me.DataSourceView.AllowNew = False
+
+                ' Locked after the view: on Mono each of these fires PositionChanged, and OnCurrent
+                ' unlocks while WinMode is still Edit.
+                Me.SetReadonly(True)
 
                 Me.StatusBarText = "View only mode."
 
@@ -945,7 +952,7 @@ Public Class frmBaseBindable
     End Sub
 
     Public Sub SEARCH_Command(ByVal cmd As Command)
-        Me.RetriveDisplayData("")
+        Me.DataSource = Me.RetriveDisplayData("")
         Me.RefreshView()
     End Sub
 
