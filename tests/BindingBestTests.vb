@@ -158,6 +158,35 @@ Public Class BindingBestTests
         Assert.Equal("1 di 4", Ctl("txtRecNumber").Text)
     End Sub
 
+    <Fact()> Sub SecondFilterByNameChangesNoProject()
+        ClickButton(Frm, EditButton)
+        ClickButton(Frm, ShowFilterButton)
+        TypeInto(Ctl("_fltr_txtProgress"), "> 60")
+        ClickButton(Frm, ApplyFilterButton)
+        ClickButton(Frm, ApplyFilterButton)
+        ClickButton(Frm, ShowFilterButton)
+        TypeInto(Ctl("_fltr_txtProjName"), "LIKE 'C%'")
+        Assert.Empty(MessageBoxes(DialogResult.Yes, Sub() ClickButton(Frm, ApplyFilterButton)))
+        Assert.Equal("Customer survey", Ctl("txtProjName").Text)
+        Assert.Equal("1 di 1", Ctl("txtRecNumber").Text)
+        Assert.Null(Frm.DataSource.GetChanges())
+    End Sub
+
+    <Fact()> Sub CancelOnAFilterPromptKeepsTheEditAndTheFilter()
+        ClickButton(Frm, ShowFilterButton)
+        TypeInto(Ctl("_fltr_txtProgress"), "> 40")
+        ClickButton(Frm, ApplyFilterButton)
+        ClickButton(Frm, EditButton)
+        TypeInto(Ctl("txtProjName"), "Zeta")
+        For Each Button As Integer In New Integer() {ShowFilterButton, ApplyFilterButton}
+            Assert.Equal(New String() {"Do you want to save changes ?"}, MessageBoxes(DialogResult.Cancel, Sub() ClickButton(Frm, Button)))
+            Assert.Equal(ViewModeEnum.ViewData, Frm.ViewMode)
+            Assert.True(Frm.FilterApplied)
+            Assert.Equal("Zeta", Ctl("txtProjName").Text)
+            Assert.Equal("1 di 2", Ctl("txtRecNumber").Text)
+        Next
+    End Sub
+
     <Fact()> Sub FilterThatIsNoExpressionShowsItsError()
         ClickButton(Frm, ShowFilterButton)
         TypeInto(Ctl("_fltr_txtProgress"), "> > 40")

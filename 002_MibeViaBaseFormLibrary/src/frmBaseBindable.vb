@@ -336,6 +336,11 @@ Public Class frmBaseBindable
     'Metodo di utth
     Protected Sub BindControl(ByVal Control As Control, ByVal ControlProperty As String, ByVal DataSource As Object, ByVal DataSourceMember As String)
 
+        ' On Mono a Binding that Clear removes stays hooked to the control's Validating and would
+        ' go on writing the text into its old source, so it is silenced first.
+        For Each Old As Binding In Control.DataBindings
+            Old.DataSourceUpdateMode = DataSourceUpdateMode.Never
+        Next
         Control.DataBindings.Clear()
 
         Dim B As New Binding(ControlProperty, DataSource, DataSourceMember)
@@ -957,29 +962,38 @@ Public Class frmBaseBindable
     End Sub
 
     Public Sub SHOW_FILTER_Command(ByVal cmd As Command)
-        If Me.ViewMode = ViewModeEnum.ViewFilters Then
-            Me.setViewMode(ViewModeEnum.ViewData)
-        Else
-            ' The filter is removed before filter view opens, so the data view behind the text
-            ' boxes holds every row again.
-            If Me.FilterApplied Then
-                Me.RemoveFilter()
+        Try
+            ' A pending edit is asked about before the filter changes; Cancel stops the command.
+            If Me.ViewMode = ViewModeEnum.ViewData And Me.isDirty Then Me.FriendSave(True)
+            If Me.ViewMode = ViewModeEnum.ViewFilters Then
+                Me.setViewMode(ViewModeEnum.ViewData)
+            Else
+                ' The filter is removed before filter view opens, so the data view behind the text
+                ' boxes holds every row again.
+                If Me.FilterApplied Then
+                    Me.RemoveFilter()
+                End If
+                Me.setViewMode(ViewModeEnum.ViewFilters)
             End If
-            Me.setViewMode(ViewModeEnum.ViewFilters)
-        End If
+        Catch ex As cancelException
+        End Try
     End Sub
 
     Public Sub APPLY_FILTER_Command(ByVal cmd As Command)
-        If Not Me.FilterApplied Then
-            ' Leaving filter view first saves the typed filter text into the row that ApplyFilter
-            ' reads.
-            If Me.ViewMode <> ViewModeEnum.ViewData Then
-                Me.setViewMode(ViewModeEnum.ViewData)
+        Try
+            If Me.ViewMode = ViewModeEnum.ViewData And Me.isDirty Then Me.FriendSave(True)
+            If Not Me.FilterApplied Then
+                ' Leaving filter view first saves the typed filter text into the row that ApplyFilter
+                ' reads.
+                If Me.ViewMode <> ViewModeEnum.ViewData Then
+                    Me.setViewMode(ViewModeEnum.ViewData)
+                End If
+                Me.ApplyFilter()
+            Else
+                Me.RemoveFilter()
             End If
-            Me.ApplyFilter()
-        Else
-            Me.RemoveFilter()
-        End If
+        Catch ex As cancelException
+        End Try
     End Sub
 
 #End Region
