@@ -35,6 +35,53 @@ Public Class LibraryTests
         Frm.Close()
     End Sub
 
+    <Fact()> Sub ConstraintViewBindsTheConstraintTable()
+        Dim Frm As New frmBaseBindable
+        Frm.Show()
+        Frm.setViewMode(ViewModeEnum.ViewConstraints)
+        Assert.Same(Frm.ConstraintSource.DefaultView, Frm.DisplaySource)
+        Frm.setViewMode(ViewModeEnum.ViewData)
+        Assert.Same(Frm.DataSourceView, Frm.DisplaySource)
+        Frm.Close()
+    End Sub
+
+    ''' <summary>A frmBaseBindable whose one row holds a null date and a null Long, each in a text box.</summary>
+    Private Class NullRowForm
+        Inherits frmBaseBindable
+        Public txtDay As New TextBox, txtCount As New TextBox
+
+        Protected Overrides Sub SetTableDefinition()
+            Me.DataSource = New DataTable("Nulls")
+            Me.DataSource.Columns.Add("Day", GetType(DateTime))
+            Me.DataSource.Columns.Add("Count", GetType(Long))
+            Me.DataSource.Rows.Add(DBNull.Value, DBNull.Value)
+        End Sub
+
+        Protected Overrides Sub BindTo_Data()
+            Me.Controls.Add(Me.txtDay)
+            Me.Controls.Add(Me.txtCount)
+            Me.BindControl(Me.txtDay, "Text", Me.DisplaySource, "Day")
+            Me.BindControl(Me.txtCount, "Text", Me.DisplaySource, "Count")
+        End Sub
+    End Class
+
+    <Fact()> Sub NullDateAndLongInTextBoxesShowTheirPlaceholdersAndParseBack()
+        Dim Frm As New NullRowForm
+        Dim Day As Date = #12/31/1899#
+        Frm.Show()
+        Assert.Equal(Day.ToString(), Frm.txtDay.Text)
+        Assert.Equal("0", Frm.txtCount.Text)
+        Frm.setWinMode(WinModeEnum.Edit)
+        TypeInto(Frm.txtCount, Frm.txtCount.Text)
+        Assert.Equal(0L, Frm.CurrentRow("Count"))
+        Frm.Close()
+    End Sub
+
+    <Fact()> Sub NavButtonsBuildWithoutTarget()
+        Dim Nav As New NavButtons(Nothing)
+        Assert.True(Nav.TabStop)
+    End Sub
+
     ''' <summary>Shows a new frmGenericModalForm, does Action once it is up, and gives its DialogResult.</summary>
     Private Function ShowModal(ByVal Action As Action(Of Form)) As DialogResult
         Dim Frm As New frmGenericModalForm

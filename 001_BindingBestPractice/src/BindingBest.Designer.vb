@@ -6,6 +6,8 @@ Partial Class BindingBest
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
+            ' The connection opened in Initialize lives as long as the form.
+            c.Dispose()
         End If
         MyBase.Dispose(disposing)
     End Sub

@@ -79,7 +79,7 @@ Public Class NavButtons
 #Region " MISC "
 
     Private Sub RefreshView()
-        If NW.DisplaySource Is Nothing Then
+        If NW Is Nothing OrElse NW.DisplaySource Is Nothing Then
             Return
         End If
         ' Position and Count come from this control's binding context for DisplaySource.

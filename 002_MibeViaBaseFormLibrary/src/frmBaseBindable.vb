@@ -405,13 +405,19 @@ Public Class frmBaseBindable
     End Sub
 
     Private Sub Default_Format_Text(ByVal sender As Object, ByVal e As ConvertEventArgs)
-        ' A DBNull value is shown as 12/31/1899 for dates, 0 for Long and "(vuoto)" for anything
-        ' else. Default_Parse_Text turns "(vuoto)" back into DBNull for string targets.
+        ' A DBNull value is shown as 12/31/1899 for date columns, 0 for Long columns and "(vuoto)"
+        ' for anything else. Default_Parse_Text turns "(vuoto)" back into DBNull for string targets.
+        ' The column's type is read from the binding, since a text box asks for String whatever it is;
+        ' the value is handed over in the type asked for, as Mono's Binding drops any other.
+        Dim ColumnType As System.Type
+        With CType(sender, Binding)
+            ColumnType = .BindingManagerBase.GetItemProperties().Find(.BindingMemberInfo.BindingField, True).PropertyType
+        End With
         If TypeOf e.Value Is System.DBNull Then
-            If e.DesiredType Is GetType(System.DateTime) Then
-                e.Value = #12/31/1899#
-            ElseIf e.DesiredType Is GetType(Long) Then
-                e.Value = 0
+            If ColumnType Is GetType(System.DateTime) Then
+                e.Value = Convert.ChangeType(#12/31/1899#, e.DesiredType)
+            ElseIf ColumnType Is GetType(Long) Then
+                e.Value = Convert.ChangeType(0, e.DesiredType)
             Else
                 e.Value = "(vuoto)"
             End If
@@ -594,7 +600,7 @@ Public Class frmBaseBindable
         Dim CurrM As CurrencyManager = CType(Me.BindingContext(Me.DisplaySource), CurrencyManager)
 
         Try
-            CurrM.RemoveAt(CurrM.Position)
+            If CurrM.Count > 0 Then CurrM.RemoveAt(CurrM.Position)
         Catch ex As Exception
             Throw ex
         End Try
@@ -779,6 +785,9 @@ Public Class frmBaseBindable
                 'case view constraint
             Case ViewModeEnum.ViewConstraints
 
+                Me.Internal_BindTo_Constraint()
+                Me.SetWidgetState_Constraint()
+                Cm = CType(Me.BindingContext(Me.DisplaySource), CurrencyManager)
 
         End Select
 
@@ -821,6 +830,9 @@ Public Class frmBaseBindable
     End Sub
 
     Public Sub RemoveFilter()
+        ' The filtered view is let go, or it stays on the table and refreshes the form on every change.
+        RemoveHandler Me.DataSourceView.ListChanged, AddressOf Me.DisplaySource_ListChanged
+        If Not Me.DataSourceView Is Me.DataSource.DefaultView Then Me.DataSourceView.Dispose()
         Me.DataSourceView = Me.DataSource.DefaultView
         Me.FilterApplied = False
         Me.setViewMode(ViewModeEnum.ViewData)

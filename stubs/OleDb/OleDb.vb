@@ -23,6 +23,10 @@ Namespace OleDb
         Public Sub Open()
             Me.Connection.Open()
         End Sub
+
+        Public Sub Dispose()
+            Me.Connection.Dispose()
+        End Sub
     End Class
 
     Public Class OleDbDataAdapter
