@@ -25,7 +25,7 @@ Partial Class BindingBest
     Friend WithEvents txtProgress As System.Windows.Forms.TextBox
     Friend WithEvents lblProgress As System.Windows.Forms.Label
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
-    Friend WithEvents qqq As System.Windows.Forms.TextBox
+    Friend WithEvents txtStartDate As System.Windows.Forms.TextBox
     Friend WithEvents cmdTest As System.Windows.Forms.Button
     Friend WithEvents dtpStartDate As System.Windows.Forms.DateTimePicker
 
@@ -37,7 +37,7 @@ Partial Class BindingBest
         Me.lblProjName = New System.Windows.Forms.Label()
         Me.txtProjDesc = New System.Windows.Forms.TextBox()
         Me.lblProjDesc = New System.Windows.Forms.Label()
-        Me.qqq = New System.Windows.Forms.TextBox()
+        Me.txtStartDate = New System.Windows.Forms.TextBox()
         Me.lblStartDate = New System.Windows.Forms.Label()
         Me.txtProgress = New System.Windows.Forms.TextBox()
         Me.lblProgress = New System.Windows.Forms.Label()
@@ -115,13 +115,13 @@ Partial Class BindingBest
         Me.lblProjDesc.TabIndex = 5
         Me.lblProjDesc.Text = "Description"
         '
-        'qqq
+        'txtStartDate
         '
-        Me.qqq.Location = New System.Drawing.Point(112, 152)
-        Me.qqq.Name = "qqq"
-        Me.qqq.Size = New System.Drawing.Size(112, 20)
-        Me.qqq.TabIndex = 8
-        Me.qqq.Text = ""
+        Me.txtStartDate.Location = New System.Drawing.Point(112, 152)
+        Me.txtStartDate.Name = "txtStartDate"
+        Me.txtStartDate.Size = New System.Drawing.Size(112, 20)
+        Me.txtStartDate.TabIndex = 8
+        Me.txtStartDate.Text = ""
         '
         'lblStartDate
         '
@@ -179,7 +179,7 @@ Partial Class BindingBest
         Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.txtProgress)
         Me.Controls.Add(Me.lblProgress)
-        Me.Controls.Add(Me.qqq)
+        Me.Controls.Add(Me.txtStartDate)
         Me.Controls.Add(Me.lblStartDate)
         Me.Controls.Add(Me.txtProjDesc)
         Me.Controls.Add(Me.lblProjDesc)
@@ -199,7 +199,7 @@ Partial Class BindingBest
         Me.Controls.SetChildIndex(Me.lblProjDesc, 0)
         Me.Controls.SetChildIndex(Me.txtProjDesc, 0)
         Me.Controls.SetChildIndex(Me.lblStartDate, 0)
-        Me.Controls.SetChildIndex(Me.qqq, 0)
+        Me.Controls.SetChildIndex(Me.txtStartDate, 0)
         Me.Controls.SetChildIndex(Me.lblProgress, 0)
         Me.Controls.SetChildIndex(Me.txtProgress, 0)
         Me.Controls.SetChildIndex(Me.Panel1, 0)
