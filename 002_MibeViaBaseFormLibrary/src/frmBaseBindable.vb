@@ -389,7 +389,6 @@ Public Class frmBaseBindable
     End Function
     Public Sub SetColumnValue(ByVal ColumnName As String, ByVal Value As Object)
         Dim itm As DataRowView = Me.CurrentRow
-        Dim r As DataRow = itm.Row
 
         Try
             'use System.Data.DataRowView to update data using the specified method
