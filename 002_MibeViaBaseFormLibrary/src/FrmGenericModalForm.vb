@@ -16,9 +16,9 @@ Public Class frmGenericModalForm
 
     Private Sub Initialize()
         ' Associazione dei comandi generici (Quit, About) ai controlli (toolbar, menu)
-        Me.CmdMgr.Commands("QUIT").CommandInstances.Add(New Object() {Me.mnuQuit, Me.tlbMain.Buttons(0)})
+        Me.CmdMgr.Commands(BaseCommand.QuitCommand).CommandInstances.Add(New Object() {Me.mnuQuit, Me.tlbMain.Buttons(0)})
 
-        Me.CmdMgr.Commands("INFO").CommandInstances.Add(New Object() {Me.mnuInfo})
+        Me.CmdMgr.Commands(BaseCommand.InfoCommand).CommandInstances.Add(New Object() {Me.mnuInfo})
 
         Me.tlbMain.Visible = True
 
@@ -32,7 +32,7 @@ Public Class frmGenericModalForm
     ''' </summary>
     Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
         If keyData = Keys.F1 Then
-            Me.CmdMgr.Commands("INFO").Execute()
+            Me.CmdMgr.Commands(BaseCommand.InfoCommand).Execute()
             Return True
         Else
             Return MyBase.ProcessDialogKey(keyData)

@@ -31,11 +31,11 @@ Public Class frmBaseForm
         Dim InfoCmd As Command
 
         ' Comando di uscita.
-        QuitCmd = New Command("QUIT", AddressOf onQuit, Nothing, "")
+        QuitCmd = New Command(BaseCommand.QuitCommand, AddressOf onQuit, Nothing, "")
         AddCommand(QuitCmd)
 
         ' comando delle info.
-        InfoCmd = New Command("INFO", AddressOf onInfo, Nothing, "")
+        InfoCmd = New Command(BaseCommand.InfoCommand, AddressOf onInfo, Nothing, "")
         AddCommand(InfoCmd)
     End Sub
 

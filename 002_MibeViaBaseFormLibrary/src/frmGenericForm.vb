@@ -14,13 +14,13 @@ Public Class frmGenericForm
     Private Sub Initialize()
         ' Runs after the base constructor has registered QUIT and INFO; Buttons(0) is btnCLose,
         ' the only toolbar button.
-        CmdMgr.Commands("QUIT").CommandInstances.Add(mnuQuit, tlbMain.Buttons(0))
-        CmdMgr.Commands("INFO").CommandInstances.Add(mnuInfo)
+        CmdMgr.Commands(BaseCommand.QuitCommand).CommandInstances.Add(mnuQuit, tlbMain.Buttons(0))
+        CmdMgr.Commands(BaseCommand.InfoCommand).CommandInstances.Add(mnuInfo)
     End Sub
 
     Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
         If keyData = System.Windows.Forms.Keys.F1 Then
-            CmdMgr.Commands("INFO").Execute()
+            CmdMgr.Commands(BaseCommand.InfoCommand).Execute()
             ' True marks F1 as handled.
             Return True
         Else
