@@ -219,6 +219,10 @@ Public Class BindingBestTests
         Me.Start()
         Frm.Menu.MenuItems(0).MenuItems(0).PerformClick()
         Assert.True(Frm.IsDisposed)
+        Me.Start()
+        Click("cmdLast")
+        ClickButton(Frm, 0)
+        Assert.True(Frm.IsDisposed)
     End Sub
     <Fact()> Sub SearchReloadsAProjectChangedInTheDatabase()
         ClickButton(Frm, EditButton)

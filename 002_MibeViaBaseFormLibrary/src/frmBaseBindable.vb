@@ -405,7 +405,7 @@ Public Class frmBaseBindable
 
     Private Sub Default_Format_Text(ByVal sender As Object, ByVal e As ConvertEventArgs)
         ' A DBNull value is shown as 12/31/1899 for date columns, 0 for Long columns and "(vuoto)"
-        ' for anything else. Default_Parse_Text turns "(vuoto)" back into DBNull for string targets.
+        ' for anything else. Default_Parse_Text turns "(vuoto)" back into DBNull.
         ' The column's type is read from the binding, since a text box asks for String whatever it is;
         ' the value is handed over in the type asked for, as Mono's Binding drops any other.
         Dim ColumnType As System.Type
@@ -429,13 +429,11 @@ Public Class frmBaseBindable
         With CType(CType(sender, Binding).BindingManagerBase.Current, DataRowView)
             If .DataView.AllowEdit Then .BeginEdit()
         End With
-        ' Only a string going to a string target is mapped. An empty box or "(vuoto)" becomes
-        ' DBNull, so an empty filter cell adds no condition.
-        If e.Value.GetType Is e.DesiredType Then
-            If TypeOf e.Value Is String Then
-                If e.Value = "(vuoto)" Or e.Value = "" Then
-                    e.Value = System.DBNull.Value
-                End If
+        ' Only a string is mapped, whatever the target type. An empty box or "(vuoto)" becomes
+        ' DBNull, so a null shown as "(vuoto)" goes back as null and an empty filter cell adds no condition.
+        If TypeOf e.Value Is String Then
+            If e.Value = "(vuoto)" Or e.Value = "" Then
+                e.Value = System.DBNull.Value
             End If
         End If
     End Sub
